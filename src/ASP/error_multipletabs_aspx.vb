@@ -85,18 +85,11 @@ Namespace ASP
             Dim head As New HtmlHead("head")
             Head1 = head
             head.ID = "Head1"
-            Dim iconLink As HtmlLink = __BuildControl__control2()
-            Dim styleLink As HtmlLink
-            Dim title As HtmlTitle
-            Dim headLiteral As Literal
             Dim parser As IParserAccessor = head
-            parser.AddParsedSubObject(iconLink)
-            styleLink = __BuildControl__control3()
-            parser.AddParsedSubObject(styleLink)
-            title = __BuildControl__control4()
-            parser.AddParsedSubObject(title)
-            headLiteral = __BuildControllitHead()
-            parser.AddParsedSubObject(headLiteral)
+            parser.AddParsedSubObject(__BuildControl__control2())
+            parser.AddParsedSubObject(__BuildControl__control3())
+            parser.AddParsedSubObject(__BuildControl__control4())
+            parser.AddParsedSubObject(__BuildControllitHead())
             ' The arguments are an offset and a length into the string resource. Segments run back
             ' to back: 0 + 679 = 679, where the next segment starts.
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 679, True))
@@ -143,11 +136,9 @@ Namespace ASP
             PageNotFoundDiv = div
             div.ID = "PageNotFoundDiv"
             div.Visible = True
-            Dim img As Image
             Dim parser As IParserAccessor = div
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                        <div class=""title"">"))
-            img = __BuildControlImage2()
-            parser.AddParsedSubObject(img)
+            parser.AddParsedSubObject(__BuildControlImage2())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(679, 689, True))
             Return div
         End Function
@@ -157,20 +148,14 @@ Namespace ASP
             Dim form As New HtmlForm()
             form1 = form
             form.ID = "form1"
-            Dim manager As RadScriptManager
-            Dim logo As HtmlImage
-            Dim div As HtmlGenericControl
             Dim parser As IParserAccessor = form
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
-            manager = __BuildControlRadScriptManager1()
-            parser.AddParsedSubObject(manager)
+            parser.AddParsedSubObject(__BuildControlRadScriptManager1())
             ' This continues the resource: 679 + 689 = 1368, and 1368 + 439 = 1807.
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(1368, 439, True))
-            logo = __BuildControlPasswordstateLogo()
-            parser.AddParsedSubObject(logo)
+            parser.AddParsedSubObject(__BuildControlPasswordstateLogo())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(1807, 542, True))
-            div = __BuildControlPageNotFoundDiv()
-            parser.AddParsedSubObject(div)
+            parser.AddParsedSubObject(__BuildControlPageNotFoundDiv())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                </div>" & vbCrLf & "            </div>" & vbCrLf & "        </div>" & vbCrLf & "    </div>" & vbCrLf))
             Return form
         End Function
@@ -181,15 +166,11 @@ Namespace ASP
             __ctrl.ViewStateEncryptionMode = ViewStateEncryptionMode.Always
             ' Culture is set before any control is built.
             InitializeCulture()
-            Dim head As HtmlHead
-            Dim form As HtmlForm
             Dim parser As IParserAccessor = __ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf & "<!DOCTYPE html>" & vbCrLf & vbCrLf & "<html xmlns=""http://www.w3.org/1999/xhtml"">" & vbCrLf))
-            head = __BuildControlHead1()
-            parser.AddParsedSubObject(head)
+            parser.AddParsedSubObject(__BuildControlHead1())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "<body class=""PageBackground"">" & vbCrLf))
-            form = __BuildControlform1()
-            parser.AddParsedSubObject(form)
+            parser.AddParsedSubObject(__BuildControlform1())
             parser.AddParsedSubObject(New LiteralControl("            " & vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf))
         End Sub
 
